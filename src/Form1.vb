@@ -19,7 +19,7 @@ Public Class Form1
     End Sub
     Private Sub btBaca_Click(sender As Object, e As EventArgs) Handles btBaca.Click
         Timer2.Enabled = True
-        Dim M As Integer = 1
+        Dim M As Integer = 0
         Dim JumlahData As String
         Dim Addres As Long = Val(dgTags.Rows(M).Cells(1).Value)
         Dim ID_M As Integer = Val(ID.Text)
