@@ -13,7 +13,7 @@ Namespace Modbus_S
                 SPort.DataBits = dataBits
                 SPort.Parity = parity
                 SPort.StopBits = stopBits
-                SPort.ReadTimeout = 400
+                SPort.ReadTimeout = 400 ' a reply not come by then is given up before Timer1 polls again
                 SPort.Open()
                 modbusStatus = portName & " opened successfully"
             Catch err As Exception
