@@ -24,7 +24,7 @@ Public Class Form1
         Dim Addres As Long = Val(dgTags.Rows(M).Cells(1).Value)
         Dim ID_M As Integer = Val(ID.Text)
         JumlahData = txtADDRL.Text
-        While (MBus.SendFc3(CByte(ID_M), CType(Addres - 40001, UInt16), CType(JumlahData, UInt16)) = False)
+        While (MBus.SendFc3(CByte(ID_M), CType(Addres - 40001, UInt16), CType(JumlahData, UInt16)) = False) AndAlso MBus.IsOpen
             Application.DoEvents()
         End While
     End Sub
@@ -70,7 +70,7 @@ Public Class Form1
         ID_Modul = Val(ID.Text)
         Jumlah = txtADDRL.Text
         ' Turns the register number into a zero-based offset, e.g. 43060 becomes 3059.
-        While (MBus.SendFc3(CByte(ID_Modul), CType((StartAddr - 40001), UInt16), CType(Jumlah, UInt16)) = False)
+        While (MBus.SendFc3(CByte(ID_Modul), CType((StartAddr - 40001), UInt16), CType(Jumlah, UInt16)) = False) AndAlso MBus.IsOpen
             Application.DoEvents()
         End While
         Call Button1_Click()

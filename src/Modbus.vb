@@ -26,6 +26,13 @@ Namespace Modbus_S
             modbusStatus = SPort.PortName & " closed successfully"
         End Sub
 
+        ' True while the port is open; a caller waiting to send stops waiting when it is shut.
+        Public ReadOnly Property IsOpen As Boolean
+            Get
+                Return SPort.IsOpen
+            End Get
+        End Property
+
         ' Writes the request and returns True; False while the port is shut or a reply is awaited.
         Public Function SendFc3(slave As Byte, start As UInt16, count As UInt16) As Boolean
             If Not SPort.IsOpen OrElse Waiting Then Return False

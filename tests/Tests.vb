@@ -56,6 +56,10 @@ Public Class Tests
         Dim f = StartForm()
         f.btDisconeck.PerformClick()
         Assert.Equal("COM5 closed successfully", f.Label1.Text)
+        ' With the port shut, Baca and each poll give up sending at once, and the poll goes on to export.
+        f.btBaca.PerformClick()
+        File.Delete("C:\wamp/www/SIDP_MELRAVIK/RTU/M2.txt")
+        Assert.True(Wait(Function() File.Exists("C:\wamp/www/SIDP_MELRAVIK/RTU/M2.txt")))
         f.btConeck.PerformClick()
         Assert.Equal("COM5 opened successfully", f.Label1.Text)
     End Sub
