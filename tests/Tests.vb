@@ -3,6 +3,7 @@
 Public Class Tests
     Implements IDisposable
     Private Const Values As String = "1.5 -2.25 100 3.75 0.5"
+    Private Const Export As String = "C:\wamp/www/SIDP_MELRAVIK/RTU/M2.txt"
     Private Peers As New List(Of Process)
     Private Form As Form1
 
@@ -58,8 +59,8 @@ Public Class Tests
         Assert.Equal("COM5 closed successfully", f.Label1.Text)
         ' With the port shut, Baca and each poll give up sending at once, and the poll goes on to export.
         f.btBaca.PerformClick()
-        File.Delete("C:\wamp/www/SIDP_MELRAVIK/RTU/M2.txt")
-        Assert.True(Wait(Function() File.Exists("C:\wamp/www/SIDP_MELRAVIK/RTU/M2.txt")))
+        File.Delete(Export)
+        Assert.True(Wait(Function() File.Exists(Export)))
         f.btConeck.PerformClick()
         Assert.Equal("COM5 opened successfully", f.Label1.Text)
     End Sub
@@ -90,7 +91,7 @@ Public Class Tests
     <Fact> Sub ReplyIsExported()
         Dim f = StartForm()
         Assert.True(Wait(Function() f.statPolling.Text = "Polling: OK"))
-        Assert.Equal("43060,1.5" & vbLf, File.ReadAllText("C:\wamp/www/SIDP_MELRAVIK/RTU/M2.txt"))
+        Assert.Equal("43060,1.5" & vbLf, File.ReadAllText(Export))
     End Sub
 
     <Fact> Sub RequestFrameHasItsCrc()
