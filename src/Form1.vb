@@ -29,10 +29,9 @@ Public Class Form1
         End While
     End Sub
     Sub MsgReceived(ByVal b As Byte())
-        Dim j As Integer = 3
         ' Bytes 0-2 are the reply header and b(2) is the data byte count, so readings start at
         ' index 3; with i = i + 3 the loop steps four bytes per reading.
-        For i As Integer = j To (CType(b(2), Integer) + 2)
+        For i As Integer = 3 To b(2) + 2
             Dim temp(3) As Byte
             ' Reverses the four big-endian bytes, since BitConverter reads little-endian on this
             ' platform.
@@ -40,9 +39,8 @@ Public Class Form1
             temp(1) = b(i + 2)
             temp(2) = b(i + 1)
             temp(3) = b(i)
-            Dim [single] As Single = BitConverter.ToSingle(temp, 0)
             ' The row index rounds to the reading number: i = 3, 7, 11 gives rows 0, 1, 2.
-            dgTags.Rows(CType(((i / 4) - 1), Integer)).Cells(2).Value = CType([single], Single)
+            dgTags.Rows(CType(((i / 4) - 1), Integer)).Cells(2).Value = BitConverter.ToSingle(temp, 0)
             i = i + 3
         Next
         Timer2.Enabled = False
